@@ -16,9 +16,9 @@ Public Class NewKey
     End Get
     Set(value As String)
       _UserComment = value
-      ' The pattern is not anchored: it matches when "Str" follows at least one word character
-      ' anywhere, so "my keyStr" and "KeyStrX" both pass.
-      IsValidKeyName = Regex.IsMatch(value, "[\w]+Str")
+      ' The whole name must be word characters ending in "Str", as the dialog asks: "ConfirmStr"
+      ' passes, "my keyStr" and "KeyStrX" do not.
+      IsValidKeyName = Regex.IsMatch(value, "^[\w]+Str$")
       NotifyPropertyChanged("UserComment")
     End Set
   End Property

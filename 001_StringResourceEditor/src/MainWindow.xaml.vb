@@ -371,16 +371,16 @@ Partial Public Class MainWindow
         If result = True Then
             ' ok, we have the new name of string. We must ensure it doesn't already exists
             Dim AlreadyExists As StringEntry
-            AlreadyExists = ContainsKey(EditedStrings, AddKDlg.ResultingKey)
+            AlreadyExists = ContainsKey(EditedStrings, AddKDlg.UserComment)
 
             ' Keys must stay unique: saving adds each key to a ResourceDictionary.
             If AlreadyExists IsNot Nothing Then
-                MessageBox.Show("This Key already exists :" & AddKDlg.ResultingKey)
+                MessageBox.Show("This Key already exists :" & AddKDlg.UserComment)
                 Return
             End If
 
             ' build an empty entry
-            Dim NewEntry As New StringEntry(AddKDlg.ResultingKey, Me.NumberOfLanguages)
+            Dim NewEntry As New StringEntry(AddKDlg.UserComment, Me.NumberOfLanguages)
             ' New keys get "--" in every language, the same placeholder used for keys missing at
             ' load time.
             For i = 0 To Me.NumberOfLanguages - 1
@@ -389,7 +389,7 @@ Partial Public Class MainWindow
 
             EditedStrings.Add(NewEntry)
 
-            MessageBox.Show("Key Added to the List : " & AddKDlg.ResultingKey & vbNewLine & vbNewLine & "(you need to save to validate changes)")
+            MessageBox.Show("Key Added to the List : " & AddKDlg.UserComment & vbNewLine & vbNewLine & "(you need to save to validate changes)")
         End If
     End Sub
 
