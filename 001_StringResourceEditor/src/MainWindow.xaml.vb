@@ -58,7 +58,7 @@ Partial Public Class MainWindow
             ListOfBaseShortName.Add(System.IO.Path.GetFileNameWithoutExtension(s))
         Next
 
-        ' When key changes are not allowed, both buttons start disabled.
+        ' When key changes are not allowed, both buttons stay disabled.
         If Application.CanWeAddOrRemoveAKey = False Then
             AddAStringButton.IsEnabled = False
             RemoveAStringButton.IsEnabled = False
@@ -394,8 +394,8 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub StringEditListView_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        ' if an entry is selected in String edit List, we can then erase it. Else, removeKey button is disabled
-        If StringEditListView.SelectedIndex < 0 Then
+        ' if an entry is selected in String edit List and keys may be removed, we can then erase it. Else, removeKey button is disabled
+        If StringEditListView.SelectedIndex < 0 OrElse Application.CanWeAddOrRemoveAKey = False Then
             RemoveAStringButton.IsEnabled = False
         Else
             RemoveAStringButton.IsEnabled = True
