@@ -1,7 +1,3 @@
-Imports System.Collections.ObjectModel
-Imports System.IO
-Imports Xunit
-
 Public Class CsvImportExportTests
 
   ' Entries are built as MainWindow.LoadAllResDic builds them: New StringEntry(Key, LggCnt), then
