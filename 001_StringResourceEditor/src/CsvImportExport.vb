@@ -28,10 +28,10 @@ Public Class CsvImportExport
       For Each StrgE As StringEntry In EditedStrings
         Dim Str As String = ""
         For L As Integer = 0 To LggCnt - 1
-          Str += StrgE.Strings(L).Value
+          Str += CsvField(StrgE.Strings(L).Value)
           If L <> LggCnt - 1 Then Str += ","
         Next
-        Sb.AppendLine(StrgE.Key & "," & Str)    ' newline with CSV info
+        Sb.AppendLine(CsvField(StrgE.Key) & "," & Str)    ' newline with CSV info
       Next
 
       ' ... then write it to file.
@@ -53,6 +53,13 @@ Public Class CsvImportExport
 
   End Function
 
+  ' A field holding a comma, a quote or a line break is quoted, its quotes doubled, so that import
+  ' reads it back whole. Other fields are written as they are.
+  Private Shared Function CsvField(ByVal Value As String) As String
+    If Value Is Nothing OrElse Value.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return Value
+    Return """" & Value.Replace("""", """""") & """"
+  End Function
+
   ' ----------------------------------------------------------------------------
   '                                IMPORT CSV
   ' ----------------------------------------------------------------------------
@@ -71,41 +78,41 @@ Public Class CsvImportExport
                                            ByVal LggCnt As Integer,
                                            ByRef FailedLineNumber As Integer) As Boolean
 
-    Dim Fs As StreamReader = Nothing  ' file stream
+    Dim Fs As FileIO.TextFieldParser = Nothing  ' file stream
+    Dim NewItems As New List(Of StringEntry)    ' EditedStrings is only replaced once all lines are read
 
     Try
-      ' Cleared before the file is opened, so any failure leaves the collection empty or partly
-      ' filled.
-      EditedStrings.Clear()    ' Remove eventual pre-existing items
-
-      Fs = New StreamReader(FileName, System.Text.Encoding.Unicode)
+      Fs = New FileIO.TextFieldParser(FileName, System.Text.Encoding.Unicode)
+      Fs.SetDelimiters(",")
+      Fs.TrimWhiteSpace = False
 
       FailedLineNumber = 0
       Do
-        Dim LineStr As String
         Dim StreStr() As String
         Dim NewItem As StringEntry
 
-        ' Counted before the end check, so on failure this is the 1-based line that failed; after
-        ' success it is the line count plus one.
+        ' Counted before the end check, so on failure this is the 1-based line that failed (a
+        ' quoted value spanning lines counts once); after success it is the line count plus one.
         FailedLineNumber += 1
 
-        If Fs.EndOfStream Then Exit Do
+        If Fs.EndOfData Then Exit Do
 
-        LineStr = Fs.ReadLine              ' Read one line of the CSV file content
-
-        ' Values are written without quotes or escaping and every comma splits, so columns only
-        ' line up when no key or value contains a comma.
-        StreStr = LineStr.Split(","c)      ' Use comma for Character separation when reading
+        ' Commas split the fields, except inside a quoted field, as written by the export.
+        StreStr = Fs.ReadFields            ' Read one line of the CSV file content
         NewItem = New StringEntry(StreStr(0), LggCnt)
         For L As Integer = 0 To LggCnt - 1
           ' A line with fewer than LggCnt + 1 fields throws and the import returns False; extra
           ' fields are ignored.
           NewItem.Strings(L) = New NotifyingString(StreStr(L + 1))   ' L + 1: because L=0 is the Resource KEY; not its Value
         Next
-        EditedStrings.Add(NewItem)
+        NewItems.Add(NewItem)
 
       Loop
+
+      EditedStrings.Clear()    ' Remove eventual pre-existing items
+      For Each Item As StringEntry In NewItems
+        EditedStrings.Add(Item)
+      Next
 
       Return True
 

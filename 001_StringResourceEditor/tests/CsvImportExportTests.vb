@@ -18,18 +18,18 @@ Public Class CsvImportExportTests
   Public Sub ExportWritesOneLinePerKeyAndImportGivesThemBack()
     Dim FileName As String = Path.GetTempFileName()
     Try
-      Dim Exported = Entries({"ConfirmStr", "Confirm", "Confirmer"}, {"CancelStr", "Cancel", "Annuler"})
+      ' The second value holds a comma, quotes and a line break.
+      Dim Exported = Entries({"ConfirmStr", "Confirm", "Confirmer"}, {"CancelStr", "Cancel, quit", "Annuler ""tout""" & vbLf & "maintenant"})
 
       Assert.True(CsvImportExport.ExportToCsvFile(FileName, Exported))
-      Assert.Equal({"ConfirmStr,Confirm,Confirmer", "CancelStr,Cancel,Annuler"},
-                   File.ReadAllLines(FileName, System.Text.Encoding.Unicode))
+      Assert.Equal("ConfirmStr,Confirm,Confirmer", File.ReadAllLines(FileName, System.Text.Encoding.Unicode)(0))
 
       Dim Imported As New ObservableCollection(Of StringEntry)
       Dim LineNum As Integer = 0
       Assert.True(CsvImportExport.ImportFromCsvFile(FileName, Imported, 2, LineNum))
       Assert.Equal({"ConfirmStr", "CancelStr"}, Imported.Select(Function(E) E.Key))
       Assert.Equal({"Confirm", "Confirmer"}, Imported(0).Strings.Select(Function(S) S.Value))
-      Assert.Equal({"Cancel", "Annuler"}, Imported(1).Strings.Select(Function(S) S.Value))
+      Assert.Equal({"Cancel, quit", "Annuler ""tout""" & vbLf & "maintenant"}, Imported(1).Strings.Select(Function(S) S.Value))
     Finally
       File.Delete(FileName)
     End Try
@@ -41,10 +41,12 @@ Public Class CsvImportExportTests
     Try
       File.WriteAllLines(FileName, {"ConfirmStr,Confirm,Confirmer", "CancelStr,Cancel"}, System.Text.Encoding.Unicode)
 
-      Dim Imported As New ObservableCollection(Of StringEntry)
+      ' A failed import leaves the grid's entries as they were.
+      Dim Imported = Entries({"KeptStr", "Kept", "Gardé"})
       Dim LineNum As Integer = 0
       Assert.False(CsvImportExport.ImportFromCsvFile(FileName, Imported, 2, LineNum))
       Assert.Equal(2, LineNum)
+      Assert.Equal({"KeptStr"}, Imported.Select(Function(E) E.Key))
     Finally
       File.Delete(FileName)
     End Try
