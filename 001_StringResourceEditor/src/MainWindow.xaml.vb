@@ -81,10 +81,11 @@ Partial Public Class MainWindow
 
         Try
             ' ResDic will be the Dictionary that contains our labels 
-            Dim newXmlReader As XmlReader = XmlReader.Create(NewLanguageFileName)
-            Dim newDic As ResourceDictionary = XamlReader.Load(newXmlReader)
+            Using newXmlReader As XmlReader = XmlReader.Create(NewLanguageFileName)
+                Dim newDic As ResourceDictionary = XamlReader.Load(newXmlReader)
 
-            Return newDic
+                Return newDic
+            End Using
         Catch ex As Exception
             Return Nothing
         End Try
@@ -123,7 +124,7 @@ Partial Public Class MainWindow
                 Dim [short] As String = Path.GetFileNameWithoutExtension(s)
                 ' Only names whose third-to-last character is "_" count, i.e. a two-character
                 ' language suffix. "Labels_en" gives "Labels"; "Labels" is skipped.
-                If [short].Substring([short].Length - 3, 1) <> "_" Then
+                If [short].Length < 3 OrElse [short].Substring([short].Length - 3, 1) <> "_" Then
                     Continue For ' this is not a res dic or at least not in the format que search
                 End If
 
@@ -196,7 +197,7 @@ Partial Public Class MainWindow
         For Each lgg As String In Me.ListOfLgg
             ' A missing or unreadable file still gets an empty dictionary, so ListOfAllResDic
             ' keeps one entry per language at the same index.
-            Dim ResDic As ResourceDictionary = TryLoadResDictionnary(FileBaseName & "_" & lgg & ".xaml")
+            Dim ResDic As ResourceDictionary = TryLoadResDictionnary(Path.Combine(BasePath, FileBaseName & "_" & lgg & ".xaml"))
 
             If ResDic IsNot Nothing Then
                 ' add all keys found in this dic to a list of all keys available in the dictionnaries in our context
@@ -447,7 +448,8 @@ Partial Public Class MainWindow
     Private Sub SaveButton_Click(sender As Object, e As RoutedEventArgs)
         Dim result As MessageBoxResult = MessageBox.Show(Me, "This will save all changes made to " & LanguageFileComboBox.SelectedItem, "", MessageBoxButton.OKCancel)
 
-        If result = MessageBoxResult.OK Then
+        ' With no base name chosen there is nothing to save.
+        If result = MessageBoxResult.OK AndAlso LanguageFileComboBox.SelectedIndex >= 0 Then
             SaveAllResDic(AllStringFilesBaseName.ElementAt(LanguageFileComboBox.SelectedIndex))
         End If
     End Sub
@@ -458,7 +460,10 @@ Partial Public Class MainWindow
         For LggIndex As Integer = 0 To Me.NumberOfLanguages - 1
             ' Uses ListOfLgg from the last load, so file i receives Strings(i), the column the
             ' user edited.
-            TrySaveResDictionnary(FileBaseName & "_" & ListOfLgg.ElementAt(LggIndex) & ".xaml", LggIndex)
+            Dim FileName As String = Path.Combine(BasePath, FileBaseName & "_" & ListOfLgg.ElementAt(LggIndex) & ".xaml")
+            If Not TrySaveResDictionnary(FileName, LggIndex) Then
+                MessageBox.Show(Me, "Save failed : " & FileName)
+            End If
         Next
     End Sub
 
