@@ -37,7 +37,7 @@ namespace WpfApplication1 {
                     {
                         // A file that fails to parse or isn't a ResourceDictionary throws here,
                         // before anything is removed, so the current language stays in place.
-                        System.Xml.XmlReader rd_xml = System.Xml.XmlReader.Create(rd_path);
+                        using System.Xml.XmlReader rd_xml = System.Xml.XmlReader.Create(rd_path);
                         System.Windows.ResourceDictionary rd = (System.Windows.ResourceDictionary)System.Windows.Markup.XamlReader.Load(rd_xml);
                         // Only a non-English language has a dictionary at index 1 to drop; English
                         // has none there, so removing it would take away another merged dictionary
