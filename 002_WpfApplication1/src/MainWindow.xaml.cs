@@ -8,7 +8,7 @@ namespace WpfApplication1 {
         private void Button1_Click(object sender, System.Windows.RoutedEventArgs e)
         {
             // English drops the loaded translation rather than loading a file.
-            Application.ChangeLanguage("en");
+            Application.ChangeLanguage(Application.FallBackLanguage);
         }
 
         private void Button2_Click(object sender, System.Windows.RoutedEventArgs e)
