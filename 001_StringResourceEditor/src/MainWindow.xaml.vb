@@ -283,8 +283,6 @@ Partial Public Class MainWindow
             gridViewColumnHeaderi.Width = 200
             gridViewColumnHeaderi.FontSize = 14
 
-            Dim GridViewColumni As New GridViewColumn
-
             Dim toThisCellTemplate As New DataTemplate
             Dim textBoxFactory As New FrameworkElementFactory(GetType(TextBox))
 
@@ -294,8 +292,8 @@ Partial Public Class MainWindow
             textBoxFactory.SetValue(FrameworkElement.MarginProperty, New Thickness(2))
             toThisCellTemplate.VisualTree = textBoxFactory
 
-            Dim gridViewColumn2 As New GridViewColumn With {.Header = gridViewColumnHeaderi, .CellTemplate = toThisCellTemplate}
-            StringEditListViewGridView.Columns.Add(gridViewColumn2)
+            Dim gridViewColumni As New GridViewColumn With {.Header = gridViewColumnHeaderi, .CellTemplate = toThisCellTemplate}
+            StringEditListViewGridView.Columns.Add(gridViewColumni)
         Next
     End Sub
 
@@ -427,7 +425,6 @@ Partial Public Class MainWindow
             Return
         End If
 
-        Dim lggOfSelectedFile As List(Of String) = LanguageForAFileBaseNames(source.SelectedItem)
         ' Loads by index into AllStringFilesBaseName rather than by the displayed short name.
         LoadAllResDic(Me.AllStringFilesBaseName.Item(source.SelectedIndex))
 
@@ -455,8 +452,6 @@ Partial Public Class MainWindow
     End Sub
 
     Public Sub SaveAllResDic(FileBaseName As String)
-        Dim ListOfLggNames = Me.LanguageForAFileBaseNames(FileBaseName)
-
         For LggIndex As Integer = 0 To Me.NumberOfLanguages - 1
             ' Uses ListOfLgg from the last load, so file i receives Strings(i), the column the
             ' user edited.
@@ -477,9 +472,7 @@ Partial Public Class MainWindow
 
         For Each SEntry As StringEntry In EditedStrings
             Dim KeyName = SEntry.Key
-            Dim value As String = Nothing
-
-            value = SEntry.Strings(LggIndex).Value
+            Dim value As String = SEntry.Strings(LggIndex).Value
 
             ResDic.Add(KeyName, value)
         Next
@@ -518,7 +511,7 @@ Partial Public Class MainWindow
             Return
         End If
 
-        Dim sortingDirection As Object
+        Dim sortingDirection As ListSortDirection
 
         ' get the current sorting Dir
         Dim dataView As ICollectionView = CollectionViewSource.GetDefaultView(StringEditListView.Items)
