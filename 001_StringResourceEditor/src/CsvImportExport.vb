@@ -78,32 +78,32 @@ Public Class CsvImportExport
                                            ByVal LggCnt As Integer,
                                            ByRef FailedLineNumber As Integer) As Boolean
 
-    Dim Fs As FileIO.TextFieldParser = Nothing  ' file stream
+    Dim Parser As FileIO.TextFieldParser = Nothing
     Dim NewItems As New List(Of StringEntry)    ' EditedStrings is only replaced once all lines are read
 
     Try
-      Fs = New FileIO.TextFieldParser(FileName, System.Text.Encoding.Unicode)
-      Fs.SetDelimiters(",")
-      Fs.TrimWhiteSpace = False
+      Parser = New FileIO.TextFieldParser(FileName, System.Text.Encoding.Unicode)
+      Parser.SetDelimiters(",")
+      Parser.TrimWhiteSpace = False
 
       FailedLineNumber = 0
       Do
-        Dim StreStr() As String
+        Dim Fields() As String
         Dim NewItem As StringEntry
 
         ' Counted before the end check, so on failure this is the 1-based line that failed (a
         ' quoted value spanning lines counts once); after success it is the line count plus one.
         FailedLineNumber += 1
 
-        If Fs.EndOfData Then Exit Do
+        If Parser.EndOfData Then Exit Do
 
         ' Commas split the fields, except inside a quoted field, as written by the export.
-        StreStr = Fs.ReadFields            ' Read one line of the CSV file content
-        NewItem = New StringEntry(StreStr(0), LggCnt)
+        Fields = Parser.ReadFields            ' Read one line of the CSV file content
+        NewItem = New StringEntry(Fields(0), LggCnt)
         For L As Integer = 0 To LggCnt - 1
           ' A line with fewer than LggCnt + 1 fields throws and the import returns False; extra
           ' fields are ignored.
-          NewItem.Strings(L) = New NotifyingString(StreStr(L + 1))   ' L + 1: because L=0 is the Resource KEY; not its Value
+          NewItem.Strings(L) = New NotifyingString(Fields(L + 1))   ' L + 1: because L=0 is the Resource KEY; not its Value
         Next
         NewItems.Add(NewItem)
 
@@ -120,8 +120,8 @@ Public Class CsvImportExport
       Return False
     Finally
       Try
-        If Fs IsNot Nothing Then
-          Fs.Close()
+        If Parser IsNot Nothing Then
+          Parser.Close()
         End If
       Catch
       End Try
