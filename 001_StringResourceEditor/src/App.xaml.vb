@@ -10,10 +10,10 @@ Class Application
   ' ----------------------------------------------------------------------------
 
   Private Sub Application_Startup(sender As Object, e As System.Windows.StartupEventArgs)
-    For Each Temp As String In e.Args
+    For Each Arg As String In e.Args
       ' Any argument containing "admin" in any letter case sets the flag, so "/Admin" and
       ' "administrator" both count.
-      If Temp.ToLower.Contains("admin") Then
+      If Arg.ToLower.Contains("admin") Then
         CanWeAddOrRemoveAKey = True
       End If
     Next

@@ -121,18 +121,18 @@ Partial Public Class MainWindow
         Else
             outList = New List(Of String)
             For Each s As String In nl
-                Dim [short] As String = Path.GetFileNameWithoutExtension(s)
+                Dim shortName As String = Path.GetFileNameWithoutExtension(s)
                 ' Only names whose third-to-last character is "_" count, i.e. a two-character
                 ' language suffix. "Labels_en" gives "Labels"; "Labels" is skipped.
-                If [short].Length < 3 OrElse [short].Substring([short].Length - 3, 1) <> "_" Then
+                If shortName.Length < 3 OrElse shortName.Substring(shortName.Length - 3, 1) <> "_" Then
                     Continue For ' this is not a res dic or at least not in the format que search
                 End If
 
-                [short] = [short].Substring(0, [short].Length - 3)
+                shortName = shortName.Substring(0, shortName.Length - 3)
 
                 ' Each language file of a set gives the same base name, so it is kept once.
-                If Not outList.Contains([short]) Then
-                    outList.Add([short])
+                If Not outList.Contains(shortName) Then
+                    outList.Add(shortName)
                 End If
             Next
         End If
@@ -144,7 +144,7 @@ Partial Public Class MainWindow
     Public Function LanguageForAFileBaseNames(FileBaseName) As List(Of String)
         Dim nl As List(Of String) = GetXamlFileNameFromDir(BasePath)
         Dim outList As List(Of String)
-        Dim [short] As String
+        Dim shortName As String
         Dim indexOfUnderLine As Integer
         Dim fileBase As String
         Dim lgg As String
@@ -154,21 +154,21 @@ Partial Public Class MainWindow
         Else
             outList = New List(Of String)
             For Each s As String In nl
-                [short] = Path.GetFileNameWithoutExtension(s)
+                shortName = Path.GetFileNameWithoutExtension(s)
                 ' Here the suffix is everything after the last underscore, of any length.
                 ' "Labels_fr" gives base "Labels" and language "fr".
-                indexOfUnderLine = [short].LastIndexOf("_")
+                indexOfUnderLine = shortName.LastIndexOf("_")
                 If indexOfUnderLine < 0 Then
                     Continue For ' this is not a res dic or at least not in the format que search
                 End If
 
-                fileBase = [short].Substring(0, indexOfUnderLine)
+                fileBase = shortName.Substring(0, indexOfUnderLine)
                 ' Base names are matched without regard to case.
                 If fileBase.ToLower <> FileBaseName.toLower Then
                     Continue For
                 End If
 
-                lgg = [short].Substring(indexOfUnderLine + 1)
+                lgg = shortName.Substring(indexOfUnderLine + 1)
                 If Not outList.Contains(lgg) Then
                     outList.Add(lgg)
                 End If
