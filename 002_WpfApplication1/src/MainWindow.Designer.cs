@@ -34,13 +34,13 @@ namespace WpfApplication1 {
             [global::System.CodeDom.Compiler.GeneratedCodeAttribute("PresentationBuildTasks", "4.0.0.0")]
             [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             set {
-                System.Windows.RoutedEventHandler value2 = new System.Windows.RoutedEventHandler(Button1_Click);
+                System.Windows.RoutedEventHandler clickHandler = new System.Windows.RoutedEventHandler(Button1_Click);
                 if ((this._Button1 != null)) {
-                    this._Button1.Click -= value2;
+                    this._Button1.Click -= clickHandler;
                 }
                 this._Button1 = value;
                 if ((this._Button1 != null)) {
-                    this._Button1.Click += value2;
+                    this._Button1.Click += clickHandler;
                 }
             }
         }
@@ -55,13 +55,13 @@ namespace WpfApplication1 {
             [global::System.CodeDom.Compiler.GeneratedCodeAttribute("PresentationBuildTasks", "4.0.0.0")]
             [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             set {
-                System.Windows.RoutedEventHandler value2 = new System.Windows.RoutedEventHandler(Button2_Click);
+                System.Windows.RoutedEventHandler clickHandler = new System.Windows.RoutedEventHandler(Button2_Click);
                 if ((this._Button2 != null)) {
-                    this._Button2.Click -= value2;
+                    this._Button2.Click -= clickHandler;
                 }
                 this._Button2 = value;
                 if ((this._Button2 != null)) {
-                    this._Button2.Click += value2;
+                    this._Button2.Click += clickHandler;
                 }
             }
         }
@@ -92,13 +92,13 @@ namespace WpfApplication1 {
             [global::System.CodeDom.Compiler.GeneratedCodeAttribute("PresentationBuildTasks", "4.0.0.0")]
             [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             set {
-                System.Windows.RoutedEventHandler value2 = new System.Windows.RoutedEventHandler(Button3_Click);
+                System.Windows.RoutedEventHandler clickHandler = new System.Windows.RoutedEventHandler(Button3_Click);
                 if ((this._Button3 != null)) {
-                    this._Button3.Click -= value2;
+                    this._Button3.Click -= clickHandler;
                 }
                 this._Button3 = value;
                 if ((this._Button3 != null)) {
-                    this._Button3.Click += value2;
+                    this._Button3.Click += clickHandler;
                 }
             }
         }
@@ -113,13 +113,13 @@ namespace WpfApplication1 {
             [global::System.CodeDom.Compiler.GeneratedCodeAttribute("PresentationBuildTasks", "4.0.0.0")]
             [global::System.Runtime.CompilerServices.MethodImpl(global::System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
             set {
-                System.Windows.RoutedEventHandler value2 = new System.Windows.RoutedEventHandler(Button4_Click);
+                System.Windows.RoutedEventHandler clickHandler = new System.Windows.RoutedEventHandler(Button4_Click);
                 if ((this._Button4 != null)) {
-                    this._Button4.Click -= value2;
+                    this._Button4.Click -= clickHandler;
                 }
                 this._Button4 = value;
                 if ((this._Button4 != null)) {
-                    this._Button4.Click += value2;
+                    this._Button4.Click += clickHandler;
                 }
             }
         }
